@@ -22,6 +22,15 @@ Public MustInherit Class FormTestBase
         key.Close()
     End Sub
 
+    ' F_RegProxyOnOff は reg を 500ms しか待たないため、値が変わるまで最大10秒待つ
+    Protected Function WaitProxyEnable(ByVal S_Expected As String) As String
+        Dim limit As Date = Now.AddSeconds(10)
+        Do While F_GetRegProxyEnable() <> S_Expected AndAlso Now < limit
+            Threading.Thread.Sleep(100)
+        Loop
+        Return F_GetRegProxyEnable()
+    End Function
+
     Protected Function ShowForm() As ProxyOnOffer3
         CloseForm()
         Form = New ProxyOnOffer3()
