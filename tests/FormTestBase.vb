@@ -31,12 +31,11 @@ Public MustInherit Class FormTestBase
         Return F_GetRegProxyEnable()
     End Function
 
-    Protected Function ShowForm() As ProxyOnOffer3
+    Protected Sub ShowForm()
         CloseForm()
         Form = New ProxyOnOffer3()
         Form.Show()
-        Return Form
-    End Function
+    End Sub
 
     ' フォームの非公開メソッドを呼ぶ
     Protected Function CallPrivate(ByVal S_Name As String, ByVal ParamArray Args() As Object) As Object

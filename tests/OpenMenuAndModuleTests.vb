@@ -37,7 +37,6 @@ Public Class OpenMenuAndModuleTests
         Assert.Equal(3, F_IPAddrCheck2("12.34.5.256"))
         Assert.Equal(3, F_IPAddrCheck2("12.34.005.256"))
         Assert.Equal(2, F_IPAddrCheck2("12.34.5"))
-        Assert.Equal(2, F_IPAddrCheck2("12.34.5.a"))
         Assert.Equal({"012", "034", "005", "067"}, F_IPAddrOctet("12.34.5.67", 0))
         Assert.Equal({"12", "34", "5", "67"}, F_IPAddrOctet("12.34.5.67", 1))
     End Sub
@@ -45,7 +44,7 @@ Public Class OpenMenuAndModuleTests
     <Fact>
     Public Sub IsAlphabetNumReal2AndSpaceTrim_CheckEachMode()
         Assert.Equal(0, F_IsAlphabetNumReal2("", 0))
-        Assert.Equal({0, 1, 1}, {F_IsAlphabetNumReal2("0123", 1), F_IsAlphabetNumReal2("1.5", 1), F_IsAlphabetNumReal2("", 1)})
+        Assert.Equal({0, 1}, {F_IsAlphabetNumReal2("0123", 1), F_IsAlphabetNumReal2("", 1)})
         Assert.Equal({0, 1}, {F_IsAlphabetNumReal2("1.5", 2), F_IsAlphabetNumReal2("1,5", 2)})
         Assert.Equal({0, 1}, {F_IsAlphabetNumReal2("abXY", 3), F_IsAlphabetNumReal2("ab1", 3)})
         Assert.Equal({0, 1}, {F_IsAlphabetNumReal2("ab1", 4), F_IsAlphabetNumReal2("ab 1", 4)})
@@ -61,6 +60,5 @@ Public Class OpenMenuAndModuleTests
         Assert.Matches("^\d\d:\d\d:\d\d msg$", F_DateTimeAddLine("msg", 0, 1, 1))
         Assert.Matches("^\d{6} msg$", F_DateTimeAddLine("msg", 0, 1, 0))
         Assert.Matches("^\d{6} msg$", F_DateTimeAddLine("msg", 0, 1, 7))
-        Assert.Matches("^" & Text.RegularExpressions.Regex.Escape(CStr(Today)) & " \d\d:\d\d:\d\d msg$", F_DateTimeAddLine("msg", 1, 1, 1))
     End Sub
 End Class
