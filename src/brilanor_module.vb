@@ -99,10 +99,11 @@ Module brilanor_module
         Dim S_MethodName As String = "F_DateTimeAddLine"
         Dim S_MethodCode As String = "0"
 
-        Dim I_WorkDayofWeek As Date = DateTime.Today
-        Dim I_WorkHour As Integer = DateTime.Now.Hour
-        Dim I_WorkMinutes As Integer = DateTime.Now.Minute
-        Dim I_WorkSecand As Integer = DateTime.Now.Second
+        Dim D_WorkNow As Date = DateTime.Now
+        Dim I_WorkDayofWeek As Date = D_WorkNow.Date
+        Dim I_WorkHour As Integer = D_WorkNow.Hour
+        Dim I_WorkMinutes As Integer = D_WorkNow.Minute
+        Dim I_WorkSecand As Integer = D_WorkNow.Second
 
         Dim S_TimeStringSep As String
         Dim S_ReturnString As String
@@ -421,6 +422,7 @@ Module brilanor_module
         p.WaitForExit()
         'プロセスの終了コードを取得
         F_RunningExe = p.ExitCode
+        p.Dispose()
 
         System.Threading.Thread.Sleep(500)
 
