@@ -312,7 +312,7 @@ Public Class ProxyOnOffer3
     End Sub
 
     Private Sub mnu_cp_mouseprop_Click(sender As Object, e As EventArgs) Handles mnu_cp_mouseprop.Click
-        Dim s_funcname As String = "mnu_cp_inetprop_Click"
+        Dim s_funcname As String = "mnu_cp_mouseprop_Click"
         Dim s_ErrorNum As String = "0"
 
         F_RunningExe(Environment.GetFolderPath(Environment.SpecialFolder.System) + "\control.exe", "main.cpl", True, True, True, "", 1)	'マウスのプロパティ

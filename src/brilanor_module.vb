@@ -100,7 +100,7 @@ Module brilanor_module
         Dim S_MethodCode As String = "0"
 
         Dim D_WorkNow As Date = DateTime.Now
-        Dim I_WorkDayofWeek As Date = D_WorkNow.Date
+        Dim D_WorkDate As Date = D_WorkNow.Date
         Dim I_WorkHour As Integer = D_WorkNow.Hour
         Dim I_WorkMinutes As Integer = D_WorkNow.Minute
         Dim I_WorkSecand As Integer = D_WorkNow.Second
@@ -116,7 +116,7 @@ Module brilanor_module
             Case 0
             Case 1
                 ' The date is appended in the current culture's format.
-                S_ReturnString &= I_WorkDayofWeek & " "
+                S_ReturnString &= D_WorkDate & " "
         End Select
         Select Case I_TimeAddFlg
             Case 0
@@ -148,7 +148,7 @@ Module brilanor_module
 
     Function F_IPAddrCheck2(ByVal S_IPAddr As String) As Integer
         'IPアドレス文字列を渡すと、チェックを行う。
-        Dim S_MethodName As String = "F_IPAddrCheck"
+        Dim S_MethodName As String = "F_IPAddrCheck2"
         Dim S_MethodCode As String = "0"
 
         Dim i As Integer
@@ -197,7 +197,7 @@ Module brilanor_module
         Dim S_WorkIPAdd() As String
 
         '入力のString をIPアドレスの４セクションに分解する
-        'I_OctetFlag で設定で３ケタにゼロ埋めする
+        'I_ZeroUmeFlag で設定で３ケタにゼロ埋めする
 
         S_WorkIPAdd = Split(S_IPAddr, ".")
 
@@ -384,7 +384,7 @@ Module brilanor_module
         ' WindowStyle は 表示形式 Normal の場合 Normal
         ' 最後に処理結果を返す
 
-        Dim S_MethodName As String = "F_GetRegProxyEnable"
+        Dim S_MethodName As String = "F_RunningExe"
         Dim S_MethodCode As String = "0"
 
         Dim processInfo As New ProcessStartInfo()
