@@ -10,8 +10,4 @@ Public Class IEProxyReload
     ByVal dwoption As UInteger, ByVal lpbuffer As UInteger, _
     ByVal dwbufferlength As UInteger) As UInteger
 
-    Private S_MethodName As String = "mnu_EnableBaloon_Click"
-    Private S_MethodCode As String = "0"
-
-
 End Class

@@ -301,13 +301,11 @@ Module brilanor_module
         Dim S_MethodCode As String = "0"
         '自分の実行ファイル名を返します。ExtLetterは拡張子です。
 
-        Dim dir As String
         Dim mod_filename As String
         Dim S_ReturnString As String
 
         F_MakeMyNameExt = ""
 
-        dir = Environment.CurrentDirectory
         mod_filename = IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
 
         S_ReturnString = ""
@@ -361,7 +359,7 @@ Module brilanor_module
         ' Returns "9" when the key is missing and also when ProxyEnable is absent. Otherwise it
         ' returns the stored value as text, "0" or "1" when set by F_RegProxyOnOff.
         If rk Is Nothing Then
-            Return CStr(9)
+            Return "9"
         End If
 
         ' 値を取得する
@@ -415,8 +413,7 @@ Module brilanor_module
         End With
 
 
-        Dim p As New Process()
-        p = Process.Start(processInfo)
+        Dim p As Process = Process.Start(processInfo)
 
         '終了するまで待機
         p.WaitForExit()
