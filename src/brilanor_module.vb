@@ -69,8 +69,8 @@ Module brilanor_module
 
 
             processInfo.FileName = "reg"
-            ' /f overwrites an existing ProxyEnable value without prompting, e.g. mode 1 gives "/d
-            ' 1".
+            ' /f overwrites an existing ProxyEnable value without prompting, e.g. mode 1 gives
+            ' "/d 1".
             processInfo.Arguments = "add " & """" & "HKCU\SOFTWARE\Microsoft\Windows\CurrentVersion\Internet Settings" & """" & " /f /v ProxyEnable /t reg_dword /d " & I_ModeFlg
             processInfo.CreateNoWindow = False     'プロセス実行時にコンソールウィンドウを開かない
             processInfo.UseShellExecute = True    'シェル機能を使用する場合はT
@@ -121,8 +121,8 @@ Module brilanor_module
         Select Case I_TimeAddFlg
             Case 0
             Case 1
-                ' Any separator flag other than 1 gives no separator, e.g. 9:05:07 becomes "090507
-                ' ". With flag 1 it becomes "09:05:07 ".
+                ' Any separator flag other than 1 gives no separator, e.g. 9:05:07 becomes
+                ' "090507 ". With flag 1 it becomes "09:05:07 ".
                 Select Case I_SeparatorFlg
                     Case 0
                         S_TimeStringSep = ""
